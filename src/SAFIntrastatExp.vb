@@ -456,8 +456,8 @@ ErrorHandler:
         End Get
     End Property
 
-    Public Property IsNETPlugin As Boolean Implements ISAFPluginNET.IsNETPlugin
+    Public Property IsNETPlugin As Boolean Implements ISAFImportExportNET.IsNETPlugin
 
-    Public Property Mode As String Implements ISAFPluginNET.Mode
+    Public Property Mode As String Implements ISAFImportExportNET.Mode
 
 End Class

@@ -369,7 +369,7 @@ Err_Renamed:
 
     ServiceName = me_SAFObject.SAFType
 
-    Call set_ParamsValue(me_Properties, New String() {"FileMask"}, UIStrings.SStr(UIStrings.safStrings.cmn_FileMask, ErrText, ErrText))
+    Call set_ParamsValue(me_Properties, New String() {"FileMask"}, UIStrings.SStr(UIStrings.safStrings.strIFileMaskXLSX, ErrText, ErrText))
 
     SetOptions = True
     me_SAFObject = Nothing
@@ -381,7 +381,7 @@ Err_Renamed:
   Private Sub Class_Initialize_Renamed()
     me_Properties = CreateParams
 
-    Call set_ParamsValue(me_Properties, New String() {"FileMask"}, UIStrings.SStr(UIStrings.safStrings.cmn_FileMask, "", ""))
+    Call set_ParamsValue(me_Properties, New String() {"FileMask"}, UIStrings.SStr(UIStrings.safStrings.strIFileMaskXLSX, "", ""))
 
     Call set_ParamsValue(me_Properties, New String() {"Mode"}, "Normal")
     Call set_ParamsValue(me_Properties, New String() {"ErrResponse"}, "Ask")
