@@ -204,7 +204,8 @@ Public Class SAFIntrastatExp
             End If
         End If
 
-        ' From here on, failures skip the statement instead of reaching ErrorHandler.
+        ' Failures of the two progress notifications skip the statement instead of reaching
+        ' ErrorHandler.
         On Error Resume Next
 
         If Not me_Callback.Notify(1, enuSAFNotifies.SAFNotifyWorkCount, "", SQLStr.Count + 1) Then
@@ -215,7 +216,10 @@ Public Class SAFIntrastatExp
         End If
 
         ' Output goes to the temp file so an existing target stays untouched if the export is
-        ' cancelled. Encoding.Default is the system ANSI code page.
+        ' cancelled. Encoding.Default is the system ANSI code page. From here on, failures to open or
+        ' write the file or to read a field reach ErrorHandler, so a broken file is not reported as a
+        ' success.
+        On Error GoTo ErrorHandler
         oFile = New System.IO.StreamWriter(TempFile, False, System.Text.Encoding.Default)
 
         ' These 36 header names must stay in the same order as the fields appended per row below.

@@ -311,6 +311,9 @@ Public Class SAFIntrastatExp2019
       End While
     End With
 
+    ' A failed save reaches Err_Renamed, so no success is reported for a file that was not
+    ' written.
+    On Error GoTo Err_Renamed
     xls.SaveAs(New FileInfo(me_FileName))
 
     If Not me_Callback.Notify(SAFEventsSource.MarkProgrEventSource, SAFBaseNotifies.ProcessMsg, UIStrings.SStr(UIStrings.safStrings.msg_sav), Nothing) Then GoTo err1
@@ -319,12 +322,14 @@ Public Class SAFIntrastatExp2019
 
     If Err.Number = 0 Then me_Callback.MsgBox(MsgType:=SAFRuntimeMsg.msgcriti, Msg:=UIStrings.SStr(UIStrings.safStrings.msg_ExSuccess), Style:=SAFMsgBoxStyle.Information, Param1:="Exporting Result", Param2:="")
 
-' This is the common exit for success, cancel and abort. It releases the record objects.
+' This is the common exit for success, cancel and abort. It releases the record objects and the
+' package.
 err1:
     On Error Resume Next
 
     me_SAFObject = Nothing
     ROBJ = Nothing
+    xls.Dispose()
 
     Exit Function
 

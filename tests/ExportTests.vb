@@ -19,6 +19,11 @@ Public Class ExportTests
         Assert.Equal({Dispatch, Arrival}, Rows.Skip(1))
         Assert.Contains("Exporting data... 100 %", Callback.Notes)
         Assert.Equal({"Data exported successfully"}, Callback.Messages)
+
+        ' A save that fails, here into a missing folder, asks instead of reporting success.
+        Dim Failed As New RecordingCallback With {.Answer = SAFMsgBoxResult.AbortResponse}
+        Export(False, Failed, Path.Combine(FileName & ".missing", "out.xlsx"))
+        Assert.Equal(SAFMsgBoxStyle.AbortRetryIgnore, Assert.Single(Failed.Styles) And SAFMsgBoxStyle.AbortRetryIgnore)
     End Sub
 
     <Theory>
