@@ -6,11 +6,11 @@ Imports Mellaria.SAF.ServFunctions
 Public Class DefaultPlugin
     Implements ISAFPluginNET
 
-    Private Sub Class_Initialize_Renamed()
+    Private Sub Class_Initialize()
         LoadSAFStrings()
     End Sub
     Public Sub New()
-        Class_Initialize_Renamed()
+        Class_Initialize()
     End Sub
 
     Private Function CreatePlugin(Name As String, Optional Language As SAFLanguageEnum = SAFLanguageEnum.SAFLanguageNO) As ISAFImportExportNET Implements ISAFPluginNET.CreatePlugin

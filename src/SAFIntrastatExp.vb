@@ -384,7 +384,7 @@ ErrorHandler:
     ''' Default parameters offered to the host: file mask from string resource 1, normal mode, and
     ''' asking on errors.
     ''' </summary>
-    Private Sub Class_Initialize_Renamed()
+    Private Sub Class_Initialize()
         me_Properties = CreateParams()
 
         ParamsValue(me_Properties, "FileMask") = UIStrings.SStr(1, "", "")
@@ -396,10 +396,10 @@ ErrorHandler:
 
     Public Sub New()
         MyBase.New()
-        Class_Initialize_Renamed()
+        Class_Initialize()
     End Sub
 
-    Private Sub Class_Terminate_Renamed()
+    Private Sub Class_Terminate()
         me_Properties = Nothing
         me_SAFObject = Nothing
         RowObject = Nothing
@@ -431,10 +431,10 @@ ErrorHandler:
     ''' first carriage return, and cuts the result to Length characters. For example, TF("AB" &amp;
     ''' vbCrLf &amp; "CD", 1) returns "A;".
     ''' </summary>
-    Private Function TF(ByVal str_Renamed As Object, ByVal Length As Integer, Optional ByVal Delimiter As String = ";", Optional ByVal Last As Boolean = False, Optional ByVal NQuotes As Boolean = False) As String
+    Private Function TF(ByVal Value As Object, ByVal Length As Integer, Optional ByVal Delimiter As String = ";", Optional ByVal Last As Boolean = False, Optional ByVal NQuotes As Boolean = False) As String
         Dim tmpStr As String
 
-        tmpStr = CStr(str_Renamed)
+        tmpStr = CStr(Value)
         If InStr(tmpStr, Chr(10)) > 0 Then tmpStr = Left(tmpStr, InStr(tmpStr, Chr(10)) - 1)
         If InStr(tmpStr, Chr(13)) > 0 Then tmpStr = Left(tmpStr, InStr(tmpStr, Chr(13)) - 1)
         If Len(tmpStr) > Length Then

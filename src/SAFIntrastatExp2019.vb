@@ -64,11 +64,11 @@ Public Class SAFIntrastatExp2019
     Dim AddTransportCost As Boolean
 
     ExportData = Nothing
-    On Error GoTo Err_Renamed
+    On Error GoTo ErrorHandler
     Counter = 1
     me_FileName = FileName
     me_SAFObject = SAFObject.SAFConnect.Parent.InitObject(SAFObject.SAFType, "", "id=" & CStr(Selection), "", SAFRecordSetType.snapshot)
-    On Error GoTo Err_Renamed
+    On Error GoTo ErrorHandler
 
     SetFileName()
 
@@ -127,7 +127,7 @@ Public Class SAFIntrastatExp2019
     ' exists in both SDConsignmD and PDReceiptD.
     dateOption = CStr(me_SAFObject.SAFConnect.GetUserOption(0, "Intrastat", "Date", "DocDate"))
 
-    On Error GoTo Err_Renamed
+    On Error GoTo ErrorHandler
 
     '1203'
 
@@ -213,7 +213,7 @@ Public Class SAFIntrastatExp2019
       GoTo err1
     End If
 
-    ' From here on, runtime errors skip the failing statement instead of reaching Err_Renamed. A
+    ' From here on, runtime errors skip the failing statement instead of reaching ErrorHandler. A
     ' field that CDbl cannot convert leaves its cell empty, and the row is still written.
     On Error Resume Next
 
@@ -311,9 +311,9 @@ Public Class SAFIntrastatExp2019
       End While
     End With
 
-    ' A failed save reaches Err_Renamed, so no success is reported for a file that was not
+    ' A failed save reaches ErrorHandler, so no success is reported for a file that was not
     ' written.
-    On Error GoTo Err_Renamed
+    On Error GoTo ErrorHandler
     xls.SaveAs(New FileInfo(me_FileName))
 
     If Not me_Callback.Notify(SAFEventsSource.MarkProgrEventSource, SAFBaseNotifies.ProcessMsg, UIStrings.SStr(UIStrings.safStrings.msg_sav), Nothing) Then GoTo err1
@@ -335,7 +335,7 @@ err1:
 
     ' Error Handler
 
-Err_Renamed:
+ErrorHandler:
     Errnum = Err.Number
     Dim errDescription As String
     errDescription = Err.Description
@@ -383,7 +383,7 @@ Err_Renamed:
   ''' <summary>
   ''' These are the defaults every instance starts with. SetOptions later overwrites only FileMask.
   ''' </summary>
-  Private Sub Class_Initialize_Renamed()
+  Private Sub Class_Initialize()
     me_Properties = CreateParams
 
     Call set_ParamsValue(me_Properties, New String() {"FileMask"}, UIStrings.SStr(UIStrings.safStrings.strIFileMaskXLSX, "", ""))
@@ -394,10 +394,10 @@ Err_Renamed:
 
   Sub New()
     MyBase.New()
-    Class_Initialize_Renamed()
+    Class_Initialize()
   End Sub
 
-  Private Sub Class_Terminate_Renamed()
+  Private Sub Class_Terminate()
     me_Properties = Nothing
     me_SAFObject = Nothing
     RowObject = Nothing
