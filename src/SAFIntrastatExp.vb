@@ -51,27 +51,27 @@ Public Class SAFIntrastatExp
     ''' the final copy.
     ''' </summary>
     Private Function ISAFImportExportNET_ExportData(ByVal SAFObject As SAFTypeLibNET.ISAFObject, ByVal Selection As Object, ByVal FileName As String) As Object Implements Mellaria.SAF.SAFPluginNET.ISAFImportExportNET.ExportData
-        Dim TmpR As Integer
+        Dim ProgressStep As Integer
         Dim errNumber As Integer
         Dim oFile As System.IO.StreamWriter = Nothing
         Dim iRowToFile As Integer
         Dim beginDate As String
         Dim endDate As String
-        Dim SQLStr As SAFTypeLibNET.ISAFObject
+        Dim Rows As SAFTypeLibNET.ISAFObject
         Dim contactPerson As String
-        Dim contacPhone As String
+        Dim contactRegNo As String
         Dim FirmCode As String
         Dim YearNo As String
         Dim MonthNo As String
         Dim ReportType As String
-        Dim SQLStr2 As String
-        Dim SQLStr0 As String = ""
-        Dim StatMONETARYValue As Double
+        Dim ShipmentQuery As String
+        Dim ReceiptQuery As String = ""
+        Dim StepPercent As Double
         Dim mystr As String
-        Dim ExportType As String
-        Dim tmpVal As String
+        Dim query As String
+        Dim LastModif As String
         Dim AddTransportCost As Boolean
-        Dim strFaktorasy As String
+        Dim AmountSum As String
 
         ISAFImportExportNET_ExportData = Nothing
         On Error GoTo ErrorHandler
@@ -107,16 +107,16 @@ Public Class SAFIntrastatExp
             beginDate = SQLDate(me_SAFObject.Field("BeginDate"))
             endDate = SQLDate(me_SAFObject.Field("EndDate"))
             contactPerson = me_SAFObject.Field("FContPerson")
-            contacPhone = me_SAFObject.Field("FCRegNo")
+            contactRegNo = me_SAFObject.Field("FCRegNo")
             FirmCode = me_SAFObject.Field("SRegNo")
-            tmpVal = me_SAFObject.Field("DOCDATE")
+            LastModif = me_SAFObject.Field("DOCDATE")
             ' Seconds are always written as "00", giving a 14-character kp value.
-            tmpVal = Vb6Format(tmpVal, "YYYYMMDDhhmm") & "00"
+            LastModif = Vb6Format(LastModif, "YYYYMMDDhhmm") & "00"
 
             ReportType = me_SAFObject.Field("Type")
         End If
 
-        If contactPerson = "" Or contacPhone = "" Then
+        If contactPerson = "" Or contactRegNo = "" Then
             me_Callback.MsgBox(123, UIStrings.SStr(UIStrings.safStrings.msg_ContactPerson), SAFMsgBoxStyle.SAFExclamation)
             GoTo ERREND
         End If
@@ -137,67 +137,67 @@ Public Class SAFIntrastatExp
         ' sum the full amount.
         AddTransportCost = CBool(me_SAFObject.SAFConnect.GetUserOption(0, "Intrastat", "AddTransportCost", True))
         If AddTransportCost Then
-            strFaktorasy = "Sum(sdr.Amount)"
+            AmountSum = "Sum(sdr.Amount)"
         Else
-            strFaktorasy = "Sum(case when sdr.quantity=0 then 0 else sdr.amount end)"
+            AmountSum = "Sum(case when sdr.quantity=0 then 0 else sdr.amount end)"
         End If
 
-        Dim Dtype As String
+        Dim dateOption As String
 
-        Dtype = CStr(me_SAFObject.SAFConnect.GetUserOption(0, "Intrastat", "Date", "DocDate"))
-        ' Dtype is spliced into both WHERE clauses as a column name. Anything not shaped like an
+        dateOption = CStr(me_SAFObject.SAFConnect.GetUserOption(0, "Intrastat", "Date", "DocDate"))
+        ' dateOption is spliced into both WHERE clauses as a column name. Anything not shaped like an
         ' identifier falls back to DocDate.
-        If Not System.Text.RegularExpressions.Regex.IsMatch(If(Dtype, ""), "^[A-Za-z_][A-Za-z0-9_]*$") Then
-            Dtype = "DocDate"
+        If Not System.Text.RegularExpressions.Regex.IsMatch(If(dateOption, ""), "^[A-Za-z_][A-Za-z0-9_]*$") Then
+            dateOption = "DocDate"
         End If
 
         On Error GoTo ErrorHandler
 
         ' Shipment flow 'L'. Its column list must match the receipt query in count and order,
         ' because both may be joined with Union All.
-        SQLStr2 = "Select 'L' as voog, " &
+        ShipmentQuery = "Select 'L' as voog, " &
         " C.Country as liige, ITD.Code as tarne, T.DeliveryLocation as koht, IT.Code as transa, ICP.Code as tehing, isnull(ICN.Code,'') as cn, ICN.Name as cnn, " &
         " SUM(SDR.NetMass) as neto, SUM(SDR.CNQuantity) as kogus, SUM(SDR.Amount) as kaups, SUM(SDR.StatAmount) as stats, SDR.Country as riik, U.Code as myh, CR.Code as kaupv, case when SCR.Code<>'' then SCR.Code else CR.Code end as statv" &
         " From SDConsignmD T inner join DDStoreDRow SDR on SDR.IDGDocument=T.ID inner join GRArticle A on SDR.IDGRarticle=A.ID" &
         " left join DRIntrCNCode ICN on A.IDDRIntrCNCode=ICN.ID left join DRIntrTermDelivery ITD on T.IDDRIntrTermDelivery=ITD.ID inner join DRIntrCustomsProc ICP on T.IDDRIntrCustomsProc=ICP.ID" &
         " left join DRIntrTransport IT on T.IDDRIntrTransport=IT.ID left join GRUnit U on ICN.IDGRUnit=U.ID left join GRCurrency CR on T.IDGRCurrency=CR.ID left join GRCurrency SCR on SDR.IDStatCurrency=SCR.ID left join GRCompany C on T.IDGRCOMPANY=C.ID" &
-        " Where T." & Dtype & ">=" & beginDate & " AND T." & Dtype & "<=" & endDate & " AND isnull(ICN.CODE,'')<>'PAKEND' AND SDR.ArticleType<>'S'" &
+        " Where T." & dateOption & ">=" & beginDate & " AND T." & dateOption & "<=" & endDate & " AND isnull(ICN.CODE,'')<>'PAKEND' AND SDR.ArticleType<>'S'" &
         " Group By C.Country, ITD.Code, T.DeliveryLocation,  IT.Code, ICP.Code, ICN.Code, ICN.Name, SDR.Country, U.Code, CR.Code, case when SCR.Code<>'' then SCR.Code else CR.Code end " &
         " Having SUM(SDR.Amount)<>0"
 
         ' Receipt flow 'S'. A country stored on the receipt's transport takes precedence over the
         ' company country.
-        SQLStr0 = SQLStr0 & "Select 'S' as voog, " &
+        ReceiptQuery = ReceiptQuery & "Select 'S' as voog, " &
         " isnull(CC.Country,c.country) as liige, ITD.Code as tarne, T.DeliveryLocation as koht, IT.Code as transa, ICP.Code as tehing, isnull(ICN.CODE,'') as cn, ICN.Name as cnn, " &
-        " SUM(SDR.NetMass) as neto, SUM(SDR.CNQuantity) as kogus, " & strFaktorasy & " as kaups, SUM(SDR.StatAmount) as stats, SDR.Country as riik, U.Code as myh, CR.Code as kaupv, case when SCR.Code<>'' then SCR.Code else CR.Code end as statv" &
+        " SUM(SDR.NetMass) as neto, SUM(SDR.CNQuantity) as kogus, " & AmountSum & " as kaups, SUM(SDR.StatAmount) as stats, SDR.Country as riik, U.Code as myh, CR.Code as kaupv, case when SCR.Code<>'' then SCR.Code else CR.Code end as statv" &
         " From PDReceiptD T inner join DDStoreDRow SDR on SDR.IDGDocument=T.ID inner join GRArticle A on SDR.IDGRarticle=A.ID" &
         " left join DRIntrCNCode ICN on A.IDDRIntrCNCode=ICN.ID left join DRIntrTermDelivery ITD on T.IDDRIntrTermDelivery=ITD.ID inner join DRIntrCustomsProc ICP on T.IDDRIntrCustomsProc=ICP.ID" &
         " left join DRIntrTransport IT on T.IDDRIntrTransport=IT.ID left join GRUnit U on ICN.IDGRUnit=U.ID left join GRCurrency CR on T.IDGRCurrency=CR.ID left join GRCurrency SCR on SDR.IDStatCurrency=SCR.ID left join GRCompany C on T.IDGRCOMPANY=C.ID left join c_pdreceiptd_trans_country cc on cc.idtransport=t.id" &
-        " Where T." & Dtype & ">=" & beginDate & " AND T." & Dtype & "<=" & endDate & " AND isnull(ICN.CODE,'')<>'PAKEND' AND SDR.ArticleType<>'S'" &
+        " Where T." & dateOption & ">=" & beginDate & " AND T." & dateOption & "<=" & endDate & " AND isnull(ICN.CODE,'')<>'PAKEND' AND SDR.ArticleType<>'S'" &
         " Group By isnull(CC.Country,c.country), ITD.Code, T.DeliveryLocation,  IT.Code, ICP.Code, ICN.Code, ICN.Name, SDR.Country, U.Code, CR.Code, case when SCR.Code<>'' then SCR.Code else CR.Code end " &
         " Having SUM(SDR.Amount)<>0"
 
         ' Option Compare Text makes these tests case-insensitive. "I" exports receipts only, "O"
         ' shipments only, and any other value both.
         If ReportType = "I" Then
-            ExportType = SQLStr0
+            query = ReceiptQuery
         ElseIf ReportType = "O" Then
-            ExportType = SQLStr2
+            query = ShipmentQuery
         Else
-            ExportType = SQLStr2 & " Union All " & SQLStr0
+            query = ShipmentQuery & " Union All " & ReceiptQuery
         End If
 
-        SQLStr = me_SAFObject.SAFConnect.Parent.InitObject(ExportType, "", "", "", SAFRecordSetType.VirRO)
+        Rows = me_SAFObject.SAFConnect.Parent.InitObject(query, "", "", "", SAFRecordSetType.VirRO)
 
-        If SQLStr Is Nothing Then
+        If Rows Is Nothing Then
             me_Callback.MsgBox(123, UIStrings.SStr(UIStrings.safStrings.msg_CannotExport), SAFMsgBoxStyle.SAFExclamation)
             GoTo ERREND
         Else
-            If SQLStr.Count <> 0 Then
+            If Rows.Count <> 0 Then
                 ' Percent per progress step over Count+1 steps. For example, with 3 rows each step
                 ' is 25 and the rows report 50, 75 and 100 %.
-                StatMONETARYValue = 100 / (SQLStr.Count + 1)
-                TmpR = 2
+                StepPercent = 100 / (Rows.Count + 1)
+                ProgressStep = 2
             Else
                 me_Callback.MsgBox(123, UIStrings.SStr(UIStrings.safStrings.msg_DontExist), SAFMsgBoxStyle.SAFExclamation)
                 GoTo ERREND
@@ -208,7 +208,7 @@ Public Class SAFIntrastatExp
         ' ErrorHandler.
         On Error Resume Next
 
-        If Not me_Callback.Notify(1, enuSAFNotifies.SAFNotifyWorkCount, "", SQLStr.Count + 1) Then
+        If Not me_Callback.Notify(1, enuSAFNotifies.SAFNotifyWorkCount, "", Rows.Count + 1) Then
             GoTo ERREND
         End If
         If Not me_Callback.Notify(1, enuSAFNotifies.SAFNotifyWorkProgress, "", 1) Then
@@ -262,11 +262,11 @@ Public Class SAFIntrastatExp
 
         oFile.WriteLine(mystr)
 
-        With SQLStr
+        With Rows
             .FirstRec()
             Do While Not .EOF
                 ' Every field ends with ";", so the last column, yxus, is always left empty.
-                mystr = tmpVal & ";"
+                mystr = LastModif & ";"
                 mystr = mystr & TF(YearNo, 4)
                 mystr = mystr & TF(MonthNo, 2)
                 mystr = mystr & TF(.Field("voog"), 1)
@@ -293,7 +293,7 @@ Public Class SAFIntrastatExp
                 ' lisakood and m2rkus are left empty.
                 mystr = mystr & ";;"
                 mystr = mystr & TF(contactPerson, 255)
-                mystr = mystr & TF(contacPhone, 8)
+                mystr = mystr & TF(contactRegNo, 8)
 
                 oFile.WriteLine(mystr)
 
@@ -301,10 +301,10 @@ Public Class SAFIntrastatExp
                 .NextRec()
                 mystr = ""
 
-                TmpR = TmpR + 1
+                ProgressStep = ProgressStep + 1
                 ' A False return from Notify means the user cancelled. The partial temp file is
                 ' then discarded.
-                If Not me_Callback.Notify(123, enuSAFNotifies.SAFNotifyWorkProgress, UIStrings.SStr(UIStrings.safStrings.msg_Export) & Vb6Format(StatMONETARYValue * (TmpR - 1), "###") & " %", Nothing) Then
+                If Not me_Callback.Notify(123, enuSAFNotifies.SAFNotifyWorkProgress, UIStrings.SStr(UIStrings.safStrings.msg_Export) & Vb6Format(StepPercent * (ProgressStep - 1), "###") & " %", Nothing) Then
                     GoTo ERREND
                 End If
             Loop
@@ -333,7 +333,7 @@ ERREND:
         oFile = Nothing
         Me.me_SAFObject = Nothing
 
-        SQLStr = Nothing
+        Rows = Nothing
 
         Exit Function
 

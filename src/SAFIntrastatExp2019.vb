@@ -43,9 +43,9 @@ Public Class SAFIntrastatExp2019
     Dim fid As StreamWriter = Nothing
     Dim rc As Integer
     Dim FContPerson As String, SRegNo As String
-    Dim i1, ii As Integer
-    Dim SummCl As String
-    Dim SumDate As Double
+    Dim ProgressStep, ii As Integer
+    Dim AmountSum As String
+    Dim StepPercent As Double
     Dim MYEAR As String, MMONTH As String, FCRegNo As String
     Dim SDBeginDate As String, SDEndDate As String
 
@@ -53,8 +53,8 @@ Public Class SAFIntrastatExp2019
 
     Dim ROBJ As ISAFObject
 
-    Dim VoogQuery As String
-    Dim EksportQuery As String = ""
+    Dim ShipmentQuery As String
+    Dim ReceiptQuery As String = ""
     Dim LastModif As String
 
     Dim doctype As String
@@ -118,9 +118,9 @@ Public Class SAFIntrastatExp2019
     AddTransportCost = CBool(me_SAFObject.SAFConnect.GetUserOption(0, "Intrastat", "AddTransportCost", True))
 
     If AddTransportCost Then
-      SummCl = "Sum(case when isnull(icp.code,'')='21' then abs(sdr.amount) else sdr.Amount end)"
+      AmountSum = "Sum(case when isnull(icp.code,'')='21' then abs(sdr.amount) else sdr.Amount end)"
     Else
-      SummCl = "Sum(case when sdr.quantity=0 then 0 else case when isnull(icp.code,'')='21' then abs(sdr.amount) else sdr.Amount end end)"
+      AmountSum = "Sum(case when sdr.quantity=0 then 0 else case when isnull(icp.code,'')='21' then abs(sdr.amount) else sdr.Amount end end)"
     End If
 
     ' This value is placed into the SQL as a column name for T. It must name a date column that
@@ -131,7 +131,7 @@ Public Class SAFIntrastatExp2019
 
     '1203'
 
-    VoogQuery = "Select '1203' as voog, " _
+    ShipmentQuery = "Select '1203' as voog, " _
                          & " C.Country as liige, ITD.Code as tarne, T.DeliveryLocation as koht, IT.Code as transa, ICP.Code as tehing, isnull(ICN.Code,'') as cn, ICN.Name as cnn, " _
                          & " SUM(case when isnull(icp.code,'')='21' then abs(sdr.netmass) else sdr.netmass end) as neto, SUM(case when isnull(icp.code,'')='21' then abs(sdr.cnquantity) else sdr.cnquantity end) as kogus, " _
                          & "SUM(case when isnull(icp.code,'')='21' then abs(sdr.amount) else sdr.Amount end) as kaups, SUM(case when isnull(icp.code,'')='21' then abs(sdr.statamount) else sdr.statAmount end) as stats, SDR.Country as riik, " _
@@ -140,8 +140,8 @@ Public Class SAFIntrastatExp2019
     ' For customs procedure code '21', mass, quantity and both amounts are taken as absolute
     ' values, so a row of -5 kg adds 5 kg. Groups whose total amount is 0 are dropped. Rows with
     ' CN code PAKEND and rows with ArticleType 'S' are excluded.
-    VoogQuery =
-      VoogQuery _
+    ShipmentQuery =
+      ShipmentQuery _
       & " From SDConsignmD T inner join DDStoreDRow SDR on SDR.IDGDocument=T.ID inner join GRArticle A on SDR.IDGRarticle=A.ID" _
       & " left join DRIntrCNCode ICN on A.IDDRIntrCNCode=ICN.ID" _
       & " left join DRIntrTermDelivery ITD on T.IDDRIntrTermDelivery=ITD.ID" _
@@ -158,19 +158,19 @@ Public Class SAFIntrastatExp2019
 
     '1204'
 
-    EksportQuery = EksportQuery _
+    ReceiptQuery = ReceiptQuery _
                          & "Select '1204' as voog, " _
                          & " isnull(CC.Country,c.country) as liige, ITD.Code as tarne, T.DeliveryLocation as koht, IT.Code as transa, ICP.Code as tehing, isnull(ICN.CODE,'') as cn, ICN.Name as cnn, " _
                          & " SUM(case when isnull(icp.code,'')='21' then abs(sdr.netmass) else sdr.netmass end) as neto, SUM(case when isnull(icp.code,'')='21' then abs(sdr.cnquantity) else sdr.cnquantity end) as kogus, " _
-                         & SummCl & " as kaups," _
+                         & AmountSum & " as kaups," _
                          & " SUM(case when isnull(icp.code,'')='21' then abs(sdr.statamount) else sdr.statAmount end) as stats, SDR.Country as riik, " _
                          & "U.Code as myh, CR.Code as kaupv, case when SCR.Code<>'' then SCR.Code else CR.Code end as statv"
 
     ' liige prefers the country from c_pdreceiptd_trans_country and falls back to the company
     ' country. If that table holds several rows for one receipt, that receipt's rows are summed
     ' once per match.
-    EksportQuery =
-      EksportQuery _
+    ReceiptQuery =
+      ReceiptQuery _
       & " From PDReceiptD T inner join DDStoreDRow SDR on SDR.IDGDocument=T.ID inner join GRArticle A on SDR.IDGRarticle=A.ID" _
       & " left join DRIntrCNCode ICN on A.IDDRIntrCNCode=ICN.ID" _
       & " left join DRIntrTermDelivery ITD on T.IDDRIntrTermDelivery=ITD.ID" _
@@ -190,11 +190,11 @@ Public Class SAFIntrastatExp2019
     ' and anything else unions both. For the Union All, both selects must keep the same column
     ' count and order.
     If doctype = "I" Then
-      query = EksportQuery
+      query = ReceiptQuery
     ElseIf doctype = "O" Then
-      query = VoogQuery
+      query = ShipmentQuery
     Else
-      query = VoogQuery & " Union All " & EksportQuery
+      query = ShipmentQuery & " Union All " & ReceiptQuery
     End If
     ROBJ = me_SAFObject.SAFConnect.Parent.InitObject(query, "", "", "", SAFRecordSetType.snapshot)
 
@@ -206,8 +206,8 @@ Public Class SAFIntrastatExp2019
     If ROBJ.Count Then
       ' The progress range is Count+1 steps. With 3 rows each step is 25, and after each row the
       ' message shows 50, 75 and 100 %.
-      SumDate = 100 / (ROBJ.Count + 1)
-      i1 = 2
+      StepPercent = 100 / (ROBJ.Count + 1)
+      ProgressStep = 2
     Else
       me_Callback.MsgBox(MsgType:=SAFRuntimeMsg.msgstr, Msg:=UIStrings.SStr(UIStrings.safStrings.msg_DontExist), Style:=SAFMsgBoxStyle.Exclamation, Param1:="", Param2:="")
       GoTo err1
@@ -301,10 +301,10 @@ Public Class SAFIntrastatExp2019
 
         .NextRec()
 
-        i1 = i1 + 1
+        ProgressStep = ProgressStep + 1
         ' If Notify returns False, the export is cancelled and the file is not saved, because
         ' SaveAs runs only after the loop.
-        If Not me_Callback.Notify(123, SAFBaseNotifies.ProcessMsg, UIStrings.SStr(UIStrings.safStrings.msg_Export) & Vb6Format(SumDate * (i1 - 1), "###") & " %", Nothing) Then
+        If Not me_Callback.Notify(123, SAFBaseNotifies.ProcessMsg, UIStrings.SStr(UIStrings.safStrings.msg_Export) & Vb6Format(StepPercent * (ProgressStep - 1), "###") & " %", Nothing) Then
           GoTo err1
         End If
         ii = ii + 1
