@@ -208,10 +208,10 @@ Public Class SAFIntrastatExp
         ' ErrorHandler.
         On Error Resume Next
 
-        If Not me_Callback.Notify(1, enuSAFNotifies.SAFNotifyWorkCount, "", Rows.Count + 1) Then
+        If Not me_Callback.Notify(SAFEventsSource.MarkProgrEventSource, enuSAFNotifies.SAFNotifyWorkCount, "", Rows.Count + 1) Then
             GoTo ERREND
         End If
-        If Not me_Callback.Notify(1, enuSAFNotifies.SAFNotifyWorkProgress, "", 1) Then
+        If Not me_Callback.Notify(SAFEventsSource.MarkProgrEventSource, enuSAFNotifies.SAFNotifyWorkProgress, "", 1) Then
             GoTo ERREND
         End If
 
@@ -310,7 +310,7 @@ Public Class SAFIntrastatExp
             Loop
         End With
 
-        If Not me_Callback.Notify(1, enuSAFNotifies.SAFNotifyWorkProgress, UIStrings.SStr(UIStrings.safStrings.msg_sav), Nothing) Then
+        If Not me_Callback.Notify(SAFEventsSource.MarkProgrEventSource, enuSAFNotifies.SAFNotifyWorkProgress, UIStrings.SStr(UIStrings.safStrings.msg_sav), Nothing) Then
             GoTo ERREND
         End If
         oFile.Close()
@@ -321,7 +321,7 @@ Public Class SAFIntrastatExp
         ' Overwrites the target; the user already confirmed this when the file existed.
         System.IO.File.Copy(TempFile, me_FileName, True)
         If Err.Number = 0 Then
-            me_Callback.MsgBox(1, UIStrings.SStr(UIStrings.safStrings.msg_ExSuccess), SAFMsgBoxStyle.SAFInformation, "Exporting Result")
+            me_Callback.MsgBox(SAFRuntimeMsg.msgcriti, UIStrings.SStr(UIStrings.safStrings.msg_ExSuccess), SAFMsgBoxStyle.SAFInformation, "Exporting Result")
         End If
 
 ' Reached on success as well. Closing the already closed writer again is absorbed by Resume Next.
@@ -364,7 +364,6 @@ ErrorHandler:
     ''' </summary>
     Private Function ISAFImportExportNET_SetOptions(ByVal SAFObject As SAFTypeLibNET.ISAFObject, ByVal Selection As Object) As Boolean Implements Mellaria.SAF.SAFPluginNET.ISAFImportExportNET.SetOptions
         Dim tmpType As String = ""
-        Dim tmpStr As String
 
         me_SAFObject = SAFObject
         If me_SAFObject Is Nothing Then
@@ -373,21 +372,18 @@ ErrorHandler:
 
         tmpType = me_SAFObject.SAFType
 
-        tmpStr = ""
-
-        ParamsValue(me_Properties, "FileMask") = UIStrings.SStr(1, tmpStr, tmpStr)
+        ParamsValue(me_Properties, "FileMask") = UIStrings.SStr(UIStrings.safStrings.strIFileMask, "", "")
         me_SAFObject = Nothing
         Return True
     End Function
 
     ''' <summary>
-    ''' Default parameters offered to the host: file mask from string resource 1, normal mode, and
-    ''' asking on errors.
+    ''' Default parameters offered to the host: the text file mask, normal mode, and asking on errors.
     ''' </summary>
     Private Sub Class_Initialize()
         me_Properties = CreateParams()
 
-        ParamsValue(me_Properties, "FileMask") = UIStrings.SStr(1, "", "")
+        ParamsValue(me_Properties, "FileMask") = UIStrings.SStr(UIStrings.safStrings.strIFileMask, "", "")
 
         ParamsValue(me_Properties, "Mode") = "Normal"
         ParamsValue(me_Properties, "ErrResponse") = "Ask"

@@ -361,10 +361,9 @@ ErrorHandler:
   ''' mask.
   ''' </summary>
   Private Function SetOptions(ByVal SAFObject As ISAFObject, ByVal Selection As Object) As Boolean Implements SAFPluginNET.ISAFImportExportNET.SetOptions
-    Dim ServiceName, ErrText As String
+    Dim ServiceName As String
 
     ServiceName = ""
-    ErrText = ""
 
     me_SAFObject = SAFObject
 
@@ -374,7 +373,7 @@ ErrorHandler:
 
     ServiceName = me_SAFObject.SAFType
 
-    Call set_ParamsValue(me_Properties, New String() {"FileMask"}, UIStrings.SStr(UIStrings.safStrings.strIFileMaskXLSX, ErrText, ErrText))
+    Call set_ParamsValue(me_Properties, New String() {"FileMask"}, UIStrings.SStr(UIStrings.safStrings.strIFileMaskXLSX, "", ""))
 
     SetOptions = True
     me_SAFObject = Nothing

@@ -43,9 +43,9 @@ Module UIStrings
         ' str_First and str_Last only mark the ends of the enum, so they and any out-of-range ID
         ' return "".
         If sID > safStrings.str_First And sID < safStrings.str_Last Then
-            If SAFLang >= SAFLanguage.SAF_ENG And SAFLang <= SAFLanguage.SAF_RUS Then s_Rep = strArray(CInt(sID), SAFLang)
+            If SAFLang >= SAFLanguage.SAF_ENG And SAFLang <= SAFLanguage.SAF_RUS Then s_Rep = strArray(sID, SAFLang)
             ' Languages outside SAF_ENG..SAF_RUS and empty entries fall back to English.
-            If Len(s_Rep) = 0 Then s_Rep = strArray(CInt(sID), SAFLanguage.SAF_ENG)
+            If Len(s_Rep) = 0 Then s_Rep = strArray(sID, SAFLanguage.SAF_ENG)
 
             ' Text pieces and Params alternate, and extra Params go at the end.
             ' "(*%s.txt)|*%s.txt" with one param "_A" gives "(*_A.txt)|*.txt", so the file masks
@@ -67,10 +67,10 @@ Module UIStrings
     End Function
 
     Private Sub Map_Str(ByRef sID As safStrings, ByRef s_Eng As String, ByRef s_Est As String, Optional ByRef s_Rus As String = "")
-        strArray(CInt(sID), SAFLanguage.SAF_ENG) = s_Eng
+        strArray(sID, SAFLanguage.SAF_ENG) = s_Eng
         ' An empty translation is stored as the English text. No entry here gives Russian, so
         ' Russian shows English.
-        strArray(CInt(sID), SAFLanguage.SAF_EST) = If(Len(s_Est) > 0, s_Est, s_Eng)
-        strArray(CInt(sID), SAFLanguage.SAF_RUS) = If(Len(s_Rus) > 0, s_Rus, s_Eng)
+        strArray(sID, SAFLanguage.SAF_EST) = If(Len(s_Est) > 0, s_Est, s_Eng)
+        strArray(sID, SAFLanguage.SAF_RUS) = If(Len(s_Rus) > 0, s_Rus, s_Eng)
     End Sub
 End Module
